@@ -382,8 +382,9 @@ Public Class Form1
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         ' Timer1 ticks once a second. After a send the count restarts at 1, not 0, so later sends
         ' come every SendingInterval ticks: with 30, the count climbs from 1 to 30 in 29 ticks and
-        ' the 30th tick sends. The count is not reset when the check box is ticked.
-        If Timer1cnt = SendingInterval Then
+        ' the 30th tick sends. The count is not reset when the check box is ticked, so a count
+        ' left past a lowered interval sends on the next tick.
+        If Timer1cnt >= SendingInterval Then
             Timer1cnt = 1
 
             Dim hexstr As String = SendingDate
