@@ -26,14 +26,18 @@ Public Class RichTextPrint
         If IsNothing(UpdateUIqueue) OrElse IsNothing(c) OrElse IsNothing(rl) Then
             Return
         End If
-        UpdateUIqueue.Enqueue((c, rl, lev))
+        SyncLock UpdateUIqueue
+            UpdateUIqueue.Enqueue((c, rl, lev))
+        End SyncLock
     End Sub
 
     Public Sub AddQueue(rl As RichTextNodeConfig, Optional lev As Integer = 0)
         If IsNothing(UpdateUIqueue) OrElse IsNothing(G_DefaultControl) OrElse IsNothing(rl) Then
             Return
         End If
-        UpdateUIqueue.Enqueue((G_DefaultControl, rl, lev))
+        SyncLock UpdateUIqueue
+            UpdateUIqueue.Enqueue((G_DefaultControl, rl, lev))
+        End SyncLock
     End Sub
 
     Private Sub RunUpdateUI()
@@ -43,7 +47,10 @@ Public Class RichTextPrint
                 Continue While
             End If
             If UpdateUIqueue.Count > 0 Then
-                Dim i = UpdateUIqueue.Dequeue()
+                Dim i As (Control, RichTextNodeConfig, Integer)
+                SyncLock UpdateUIqueue
+                    i = UpdateUIqueue.Dequeue()
+                End SyncLock
                 OutputLogsToTheControl(i.Item1, i.Item2, i.Item3)
             End If
             Thread.Sleep(1)

@@ -87,4 +87,19 @@ Public Class CommunicationProtocolTests
         Assert.Equal("TCP已连接", state.Text)
         Assert.Equal("AB CD", downlink.Text)
     End Sub
+
+    <Fact>
+    Public Sub LinesLoggedFromSeveralThreadsAtOnceAreAllPrinted()
+        ' With a handle, the lines are appended on this thread while WaitUntil pumps.
+        Log.CreateControl()
+        Dim writers As List(Of Threading.Thread) = Enumerable.Range(0, 4).Select(
+            Function(n) New Threading.Thread(Sub()
+                                                 For i As Integer = 1 To 100
+                                                     Print.AddQueue(New RichTextNodeConfig("line", Color.Black), 1)
+                                                 Next
+                                             End Sub)).ToList()
+        writers.ForEach(Sub(writer) writer.Start())
+        writers.ForEach(Sub(writer) writer.Join())
+        Assert.True(WaitUntil(Function() Log.Lines.Count(Function(line) line.EndsWith("line")) = 400, 10000))
+    End Sub
 End Class
