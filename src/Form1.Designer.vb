@@ -249,7 +249,7 @@ Partial Class Form1
         Me.Cbo_Baud.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.Cbo_Baud.Font = New System.Drawing.Font("Consolas", 9.75!)
         Me.Cbo_Baud.FormattingEnabled = True
-        Me.Cbo_Baud.Items.AddRange(New Object() {"1200", "2400", "4800", "9600", "19200", "38400", "57600", "115200", "256000", "512000", "9216000", "1000000"})
+        Me.Cbo_Baud.Items.AddRange(New Object() {"1200", "2400", "4800", "9600", "19200", "38400", "57600", "115200", "256000", "512000", "921600", "1000000"})
         Me.Cbo_Baud.Location = New System.Drawing.Point(288, 5)
         Me.Cbo_Baud.Margin = New System.Windows.Forms.Padding(4, 5, 4, 5)
         Me.Cbo_Baud.Name = "Cbo_Baud"

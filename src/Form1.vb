@@ -88,6 +88,7 @@ Public Class Form1
                         ' into the same batch before processing.
                         Thread.Sleep(5)
                     Else
+                        isListen = False
                         Exit Sub
                     End If
                 Loop While Stream.BytesToRead > 0

@@ -115,11 +115,18 @@ Public Class FormTests
     Public Sub PortOpensAndCloses()
         Assert.Equal("关闭", Form.Btn_OpenPort.Text)
         Assert.False(Form.Cbo_Port.Enabled)
+        ' Windows also raises DataReceived for an EOF byte (1A) after an earlier call has read it.
+        GetType(Form1).GetMethod("SerialPort1_DataReceived", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Form, {Form.SerialPort1, Nothing})
         Form.Btn_OpenPort.PerformClick()
         Assert.False(Form.SerialPort1.IsOpen)
         Assert.Equal("打开", Form.Btn_OpenPort.Text)
         Assert.True(Form.Cbo_Port.Enabled)
         Assert.True(Logged("已清除未完成的通信命令"))
+
+        Assert.Contains("921600", Form.Cbo_Baud.Items.Cast(Of String))
+        Form.Cbo_Baud.SelectedItem = "921600"
+        Form.Btn_OpenPort.PerformClick()
+        Assert.Equal(921600, Form.SerialPort1.BaudRate)
     End Sub
 
     <Fact>
