@@ -22,7 +22,7 @@ Public Class SendNode
 
     Public Property RecvStatus As Integer
 
-    Public Property RecvDataLisr As List(Of Byte())
+    Public Property RecvDataList As List(Of Byte())
     Public Property TipInfo As String
 
     Public Property MaxResendCount As Integer
@@ -30,10 +30,10 @@ Public Class SendNode
     Public Property IsRecvData As Boolean '是否需要接收
     Public Property Control As System.Windows.Forms.Control
 
-    Public Sub New(mCommandType As Integer, Optional mMaxResendCoun As Integer = 3)
+    Public Sub New(mCommandType As Integer, Optional mMaxResendCount As Integer = 3)
         CommandType = mCommandType
-        RecvDataLisr = New List(Of Byte())
-        MaxResendCount = mMaxResendCoun
+        RecvDataList = New List(Of Byte())
+        MaxResendCount = mMaxResendCount
         IsRecvData = True
     End Sub
     Public Sub SetControl(mControl As System.Windows.Forms.Control)
@@ -43,9 +43,9 @@ Public Class SendNode
         SendData = Mysenddata
         SendInterval = 0
         SendTimeout = 1000
-        RecvStatus = 0
-        SendStatus = 0
-        RecvDataLisr = New List(Of Byte())
+        RecvStatus = RecvStatusEnum.None
+        SendStatus = SendStatusEnum.None
+        RecvDataList = New List(Of Byte())
     End Sub
     ''' <summary>
     ''' Both statuses go back to None, so NeedResend reports true for the new data.
@@ -54,15 +54,15 @@ Public Class SendNode
         SendData = Mysenddata
         SendInterval = 0
         SendTimeout = gSendTimeout
-        RecvStatus = 0
-        SendStatus = 0
+        RecvStatus = RecvStatusEnum.None
+        SendStatus = SendStatusEnum.None
     End Sub
     Public Sub AddRecvData(RecvData As Byte())
         ' The list property is publicly settable, so it may be Nothing here.
-        If RecvDataLisr Is Nothing Then
-            RecvDataLisr = New List(Of Byte())
+        If RecvDataList Is Nothing Then
+            RecvDataList = New List(Of Byte())
         End If
-        RecvDataLisr.Add(RecvData)
+        RecvDataList.Add(RecvData)
     End Sub
     ''' <summary>
     ''' A node never marked as sent always needs sending. Once a reply has been recorded after a
@@ -105,13 +105,13 @@ Public Class SendNode
         SendTime = Now
         SendCount = 0
     End Sub
-    Public Sub RecvRefresh(Mysenddata As Byte())
-        AddRecvData(Mysenddata)
+    Public Sub RecvRefresh(Myrecvdata As Byte())
+        AddRecvData(Myrecvdata)
         RecvStatus = RecvStatusEnum.Recv
     End Sub
 
-    Public Sub SetTipInfo(Mysenddata As String)
-        TipInfo = Mysenddata
+    Public Sub SetTipInfo(mTipInfo As String)
+        TipInfo = mTipInfo
     End Sub
 
 
