@@ -10,13 +10,13 @@ Public Class ZALVERO
     ''' Frame layout is 55 AA, version, cmd, payload length, payload, then one checksum byte over
     ''' every byte before it.
     ''' </summary>
-    Public Shared Function PackData(cmd As Byte, parbyf As Byte()) As Byte()
+    Public Shared Function PackData(cmd As Byte, payload As Byte()) As Byte()
         Dim bf As List(Of Byte) = New List(Of Byte)()
         bf.AddRange(HeadData)
         bf.Add(protocolVersion)
         bf.Add(cmd)
-        bf.AddRange(SharedFunction.IntToByteLB(parbyf.Length))
-        bf.AddRange(parbyf)
+        bf.AddRange(SharedFunction.IntToByteLB(payload.Length))
+        bf.AddRange(payload)
         bf.Add(SharedFunction.GetCheckSumMod2(bf.ToArray()))
         Return bf.ToArray()
     End Function
