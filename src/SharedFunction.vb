@@ -20,7 +20,7 @@ Public Class SharedFunction
             m_Serial.Parity = Parity.Even
             m_Serial.Open()
             Return True
-        Catch i As Exception
+        Catch ex As Exception
             Return False
         End Try
 
@@ -171,20 +171,20 @@ Public Class SharedFunction
         Return checkCode
     End Function
 
-    Public Shared Sub SetFromUI(control As Control, mText As String, textcolor As Color, cbolor As Color)
+    Public Shared Sub SetFromUI(control As Control, mText As String, textcolor As Color, backcolor As Color)
         If IsNothing(control) Then
             Return
         End If
         If control.InvokeRequired Then
             Dim SetUI As New delSetFromUI(AddressOf SetFromUI)
-            control.Invoke(SetUI, control, mText, textcolor, cbolor)
+            control.Invoke(SetUI, control, mText, textcolor, backcolor)
         Else
             control.Text = mText
             control.ForeColor = textcolor
-            control.BackColor = cbolor
+            control.BackColor = backcolor
         End If
     End Sub
 
-    Public Delegate Sub delSetFromUI(control As Control, mText As String, textcolor As Color, cbolor As Color)
+    Public Delegate Sub delSetFromUI(control As Control, mText As String, textcolor As Color, backcolor As Color)
 
 End Class
