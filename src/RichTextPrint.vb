@@ -57,15 +57,15 @@ Public Class RichTextPrint
         End While
 
     End Sub
-    Public Shared Function OutputLogsToTheControl(c As Control, config As RichTextNodeConfig, Controltype As Integer) As Boolean
+    Public Shared Function OutputLogsToTheControl(c As Control, config As RichTextNodeConfig, lev As Integer) As Boolean
         Try
             ' Invoke blocks the writer until the UI thread has appended, so entries print one at a
             ' time in queue order.
             If c.InvokeRequired Then
                 Dim DelegateOutput As New Deleg_OutputLogsToTheControl(AddressOf OutputLogsToTheControl)
-                c.Invoke(DelegateOutput, c, config, Controltype)
+                c.Invoke(DelegateOutput, c, config, lev)
             Else
-                If Not (Controltype < level) Then
+                If Not (lev < level) Then
                     ' A non-RichTextBox fails this cast; the exception is swallowed and the entry
                     ' lost.
                     Dim rct As RichTextBox = c
@@ -88,7 +88,7 @@ Public Class RichTextPrint
 
         End Try
     End Function
-    Delegate Function Deleg_OutputLogsToTheControl(c As Control, config As RichTextNodeConfig, Controltype As Integer) As Boolean
+    Delegate Function Deleg_OutputLogsToTheControl(c As Control, config As RichTextNodeConfig, lev As Integer) As Boolean
     Public Shared Function AddTimeStamps(str As String) As String
         Return Now.ToString("yyyy-MM-dd HH:mm:ss:fff") & " " & str
     End Function
