@@ -351,8 +351,8 @@ Public Class Form1
     End Sub
 
     Public SendingInterval As Integer = 0
-    Public SendingInterval1 As Integer = 0
-    Public SendingDate As String = ""
+    Public OSDSendingInterval As Integer = 0
+    Public SendingData As String = ""
     Public Timer1cnt As Integer = 0
     Public Timer2cnt As Integer = 0
 
@@ -364,8 +364,8 @@ Public Class Form1
             ' TryParse writes 0 on failure and replaces the preset 30, so bad input fails the
             ' check below.
             Integer.TryParse(Me.TextBox7.Text, SendingInterval)
-            SendingDate = Me.TextBox8.Text
-            If SendingInterval < 1 OrElse String.IsNullOrEmpty(SendingDate) Then
+            SendingData = Me.TextBox8.Text
+            If SendingInterval < 1 OrElse String.IsNullOrEmpty(SendingData) Then
                 MsgBox("请输入正确的发送间隔和发送内容！")
                 ' Unchecking here re-enters this handler through the Else branch, which re-enables
                 ' both text boxes.
@@ -388,7 +388,7 @@ Public Class Form1
         If Timer1cnt >= SendingInterval Then
             Timer1cnt = 1
 
-            Dim hexstr As String = SendingDate
+            Dim hexstr As String = SendingData
             If G_CommunicationProtocol.getIsFlowList() = True Then
                 MsgBox("正在通信中！")
                 Exit Sub
@@ -440,11 +440,11 @@ Public Class Form1
     Private Sub CheckBox2_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox2.CheckedChanged
         If Me.CheckBox2.Checked = True Then
             Me.TextBox9.Enabled = False
-            SendingInterval1 = 500
+            OSDSendingInterval = 500
             ' TryParse writes 0 on failure and replaces the preset 500, so bad input falls into
             ' the check below.
-            Integer.TryParse(Me.TextBox9.Text, SendingInterval1)
-            If SendingInterval1 < 1 Then
+            Integer.TryParse(Me.TextBox9.Text, OSDSendingInterval)
+            If OSDSendingInterval < 1 Then
                 MsgBox("请输入正确的发送间隔！")
                 ' Unchecking here re-enters this handler through the Else branch, which stops
                 ' Timer2 and re-enables the text box.
@@ -455,7 +455,7 @@ Public Class Form1
             Timer2.Interval = 10
             ' Timer2 ticks every 10 ms, so the millisecond entry becomes a tick count. "/" yields
             ' a Double and the assignment rounds to even: 500 gives 50, 15 gives 2, 5 gives 0.
-            SendingInterval1 = SendingInterval1 / 10
+            OSDSendingInterval = OSDSendingInterval / 10
             Timer2.Start()
         Else
             OSDbufSN = 1
@@ -463,21 +463,21 @@ Public Class Form1
             Me.TextBox9.Enabled = True
         End If
     End Sub
-    Public cntSendingInterval1 As Integer = 0
+    Public cntOSDSendingInterval As Integer = 0
     Private Sub Timer2_Tick(sender As Object, e As EventArgs) Handles Timer2.Tick
-        If cntSendingInterval1 < SendingInterval1 Then
-            cntSendingInterval1 += 1
+        If cntOSDSendingInterval < OSDSendingInterval Then
+            cntOSDSendingInterval += 1
         Else
             If G_CommunicationProtocol.getIsFlowList1 = True Then
                 ' While a flow is busy the counter stays at the limit, so the next 10 ms tick
                 ' retries at once instead of waiting a full interval.
-                cntSendingInterval1 = SendingInterval1
+                cntOSDSendingInterval = OSDSendingInterval
                 Exit Sub
             End If
             G_CommunicationProtocol.ClearFlowNode(False)
             G_CommunicationProtocol.setIsFlowList(True)
             Dim tmpdatali As New List(Of Byte)
-            Dim newSN As Integer = GetNewSNTimeDate(OSDbufSN)
+            Dim newSN As Integer = GetNewSN(OSDbufSN)
 
             Dim OSDinput As String = GetSnString(newSN)
             Dim osd As String = $"R:{OSDinput} B:{OSDinput} D:{OSDinput} TD:{OSDinput} HD:{OSDinput} S:{OSDinput} HC:{OSDinput} HR:{OSDinput}"
@@ -501,7 +501,7 @@ Public Class Form1
             G_CommunicationProtocol.ClearFlowNode(False)
             Call G_CommunicationProtocol.AddFlowNode("设置OSD内容", node)
             Console.WriteLine("发送OSD内容")
-            cntSendingInterval1 = 0
+            cntOSDSendingInterval = 0
         End If
     End Sub
 
@@ -509,7 +509,7 @@ Public Class Form1
     ''' Advances the caller's counter through 2 to 10 and then back to 1, returning the new value: 9
     ''' gives 10, 10 gives 1. Starting from 1, as CheckBox2 sets it, the first OSD shows 02.
     ''' </summary>
-    Public Function GetNewSNTimeDate(ByRef sn As Integer) As Integer
+    Public Function GetNewSN(ByRef sn As Integer) As Integer
         Dim result As Integer = 1
         If sn > 9 Then
             result = 1
