@@ -74,15 +74,15 @@ Public Class Form1
             isListen = True
 
             Static j As Integer = 0
-            Dim Stream As SerialPort = CType(sender, SerialPort)
+            Dim port As SerialPort = CType(sender, SerialPort)
 
             Try
                 Do
 
-                    j = Stream.BytesToRead ''提取字符数
+                    j = port.BytesToRead ''提取字符数
                     If j > 0 Then
                         Dim tmp(j - 1) As Byte ''创建一个接收容器
-                        Stream.Read(tmp, 0, j) ''一次读取j个字节
+                        port.Read(tmp, 0, j) ''一次读取j个字节
                         recvBufferli.AddRange(tmp)
                         ' The short pause lets the rest of a frame arrive so the loop gathers it
                         ' into the same batch before processing.
@@ -91,7 +91,7 @@ Public Class Form1
                         isListen = False
                         Exit Sub
                     End If
-                Loop While Stream.BytesToRead > 0
+                Loop While port.BytesToRead > 0
 
 
                 If recvBufferli.Count > 0 Then
@@ -284,8 +284,8 @@ Public Class Form1
     End Sub
 
     Private Sub Button13_Click(sender As Object, e As EventArgs) Handles Button13.Click
-        Dim hexstr As String = Me.TextBox3.Text
-        Dim data As Byte() = Encoding.ASCII.GetBytes(hexstr)
+        Dim pidstr As String = Me.TextBox3.Text
+        Dim data As Byte() = Encoding.ASCII.GetBytes(pidstr)
         If IsNothing(data) OrElse data.Length = 0 Then
             MsgBox("请输入正确的产品ID！")
             Exit Sub
@@ -326,8 +326,8 @@ Public Class Form1
     End Sub
 
     Private Sub Button14_Click(sender As Object, e As EventArgs) Handles Button14.Click
-        Dim hexstr As String = Me.TextBox4.Text
-        Dim data As Byte() = Encoding.ASCII.GetBytes(hexstr)
+        Dim domainstr As String = Me.TextBox4.Text
+        Dim data As Byte() = Encoding.ASCII.GetBytes(domainstr)
         If IsNothing(data) OrElse data.Length = 0 Then
             MsgBox("请输入正确的产品ID！")
             Exit Sub
