@@ -98,8 +98,7 @@ Public Class Form1
                     ' The batch is copied out and the shared list cleared, so the next event
                     ' starts empty and the copy handed to printing and parsing is not touched by
                     ' later reads.
-                    Dim temp(recvBufferli.Count - 1) As Byte
-                    Array.Copy(recvBufferli.ToArray, 0, temp, 0, temp.Length)
+                    Dim temp As Byte() = recvBufferli.ToArray
                     recvBufferli.Clear()
                     G_RichTextPrint.AddQueue(Me.RichTextBox1, New RichTextNodeConfig(New Object() {"RX:", Color.Green, New Font("宋体", 8), temp}), 1)
 
