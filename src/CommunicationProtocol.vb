@@ -47,7 +47,7 @@ Public Class CommunicationProtocol
     ''' <summary>
     ''' True while the flow still holds a node.
     ''' </summary>
-    Public Function getIsFlowList1() As Boolean
+    Public Function getHasFlowNode() As Boolean
         SyncLock FlowLock
             Return FlowList.Count > 0
         End SyncLock

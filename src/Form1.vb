@@ -467,7 +467,7 @@ Public Class Form1
         If cntOSDSendingInterval < OSDSendingInterval Then
             cntOSDSendingInterval += 1
         Else
-            If G_CommunicationProtocol.getIsFlowList1 = True Then
+            If G_CommunicationProtocol.getHasFlowNode = True Then
                 ' While a flow is busy the counter stays at the limit, so the next 10 ms tick
                 ' retries at once instead of waiting a full interval.
                 cntOSDSendingInterval = OSDSendingInterval

@@ -65,7 +65,7 @@ Public Class CommunicationProtocolTests
         Protocol.setIsFlowList(True)
         Protocol.AddFlowNode("查询网络状态", node)
         Assert.True(WaitUntil(Function() Log.Text.Contains("查询网络状态:串口发送数据失败")))
-        Assert.True(WaitUntil(Function() Not Protocol.getIsFlowList() AndAlso Not Protocol.getIsFlowList1()))
+        Assert.True(WaitUntil(Function() Not Protocol.getIsFlowList() AndAlso Not Protocol.getHasFlowNode()))
 
         Protocol.setIsFlowList(True)
         Assert.True(WaitUntil(Function() Not Protocol.getIsFlowList()))
