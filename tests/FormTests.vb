@@ -61,8 +61,9 @@ Public Module BoardEnd
 End Module
 
 ''' <summary>
-''' One test a job, through Form1 as the program's start joins it: the window shown, the serial
-''' event thread on its port, the port picked and opened with the window's own controls.
+''' One test for each thing the tool does, through Form1 as the program's start joins it: the
+''' window shown, the serial event thread on its port, the port picked and opened with the
+''' window's own controls.
 ''' </summary>
 Public Class FormTests
     Implements IDisposable
@@ -103,7 +104,7 @@ Public Class FormTests
     End Function
 
     ''' <summary>
-    ''' Checks the frame the job sent, answers it as the board does and waits for the success line.
+    ''' Checks the frame the window sent, answers it as the board does and waits for the success line.
     ''' </summary>
     Private Sub ExpectAnswered(frame As String, answer As String, name As String)
         Assert.Equal(frame, BoardEnd.ReadFrame())
